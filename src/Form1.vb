@@ -21,12 +21,12 @@ Public Class Form1
         Label2.Text = "Scansione file PDF..."
         Me.Refresh()
 
-        ' Every file in c:\docs is removed so no sheet from an earlier run is picked up by the
+        ' Every file in CartellaDocs is removed so no sheet from an earlier run is picked up by the
         ' scan below.
-        Directory.CreateDirectory("c:\docs")
+        Directory.CreateDirectory(CartellaDocs)
 
-        If Dir("c:\docs\*.*") <> "" Then
-            Kill("c:\docs\*.*")
+        If Dir(Path.Combine(CartellaDocs, "*.*")) <> "" Then
+            Kill(Path.Combine(CartellaDocs, "*.*"))
         End If
 
         ' The PDF path comes from the command line; without one a fixed path is used.
@@ -40,16 +40,16 @@ Public Class Form1
             End
         End If
 
-        File.Copy(SorgentePDF, "c:\docs\OK_pdftopng.PDF", True)
+        File.Copy(SorgentePDF, Path.Combine(CartellaDocs, "OK_pdftopng.PDF"), True)
 
 
         Dim CON As Long
         Dim EmpInquadramento, EmpControllo, EmpControlloSC As String
 
         'Converto PDF in PNG100
-        Dim proc As Process = Process.Start(Application.StartupPath & "\PDFtoIMG.exe")
+        Dim proc As Process = Process.Start(Path.Combine(Application.StartupPath, "PDFtoIMG.exe"))
         ' Waiting is required because the scan below reads the Immagine<N>.PNG files the converter
-        ' writes into c:\docs.
+        ' writes into CartellaDocs.
         proc.WaitForExit()
 
 
@@ -59,9 +59,9 @@ Public Class Form1
         ' Sheets 1 to 100 are probed and gaps are skipped. Format pads the number, e.g. sheet 3 of
         ' Mappa.Pdf becomes Mappa_(03).PNG.
         For CON = 1 To 99 + 1
-            If (Dir("c:\docs\Immagine" & CON.ToString & ".PNG")) <> "" Then
-                FileRemoto = "c:\docs\Immagine" & CON.ToString & ".PNG"
-                FileLocale = Path.GetDirectoryName(SorgentePDF) & "\" & Path.GetFileNameWithoutExtension(SorgentePDF) & "_(" & Format(CON, "00") & ").PNG"
+            If (Dir(Path.Combine(CartellaDocs, "Immagine" & CON.ToString & ".PNG"))) <> "" Then
+                FileRemoto = Path.Combine(CartellaDocs, "Immagine" & CON.ToString & ".PNG")
+                FileLocale = Path.GetDirectoryName(SorgentePDF) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(SorgentePDF) & "_(" & Format(CON, "00") & ").PNG"
                 MakeTrasparent()
             End If
         Next
@@ -75,7 +75,7 @@ Public Class Form1
 
             ' This must build the same name the first loop wrote, or the monochrome sheets are not
             ' found.
-            FileRemoto = Path.GetDirectoryName(SorgentePDF) & "\" & Path.GetFileNameWithoutExtension(SorgentePDF) & "_(" & Format(CON, "00") & ").PNG"
+            FileRemoto = Path.GetDirectoryName(SorgentePDF) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(SorgentePDF) & "_(" & Format(CON, "00") & ").PNG"
 
             If (Dir(FileRemoto)) <> "" Then
 
@@ -114,7 +114,7 @@ Public Class Form1
                 FileNome = Replace(FileNome, "_(", "_")
                 FileNome = Replace(FileNome, ").", ".")
 
-                FileRemoto = Path.GetDirectoryName(FileRemoto) & "\" & FileNome
+                FileRemoto = Path.Combine(Path.GetDirectoryName(FileRemoto), FileNome)
                 EmpInquadramento = Path.ChangeExtension(FileRemoto, ".EMP")
 
                 Trasparenzia(FileRemoto)
@@ -138,7 +138,7 @@ Public Class Form1
 
         ' End then closes the program, so this whole pass runs once per launch.
         My.Computer.FileSystem.WriteAllText(Path.ChangeExtension(SorgentePDF, "MAP"), EmpControllo, False, System.Text.Encoding.ASCII)
-        My.Computer.FileSystem.WriteAllText(Path.GetDirectoryName(SorgentePDF) & "\" & Path.GetFileNameWithoutExtension(SorgentePDF) & "_SC.MAP", EmpControlloSC, False, System.Text.Encoding.ASCII)
+        My.Computer.FileSystem.WriteAllText(Path.GetDirectoryName(SorgentePDF) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(SorgentePDF) & "_SC.MAP", EmpControlloSC, False, System.Text.Encoding.ASCII)
 
         End
 

@@ -64,8 +64,8 @@ Module Module1
         ' Alt+PrintScreen copies the active window to the clipboard, which was cleared first.
         SendKeys.Send("%{PRTSC}")
 
-        If Dir(Application.StartupPath & "\OK_SalvaIstantanea.EXE") <> "" Then
-            Process.Start(Application.StartupPath & "\OK_SalvaIstantanea.EXE")
+        If Dir(IO.Path.Combine(Application.StartupPath, "OK_SalvaIstantanea.EXE")) <> "" Then
+            Process.Start(IO.Path.Combine(Application.StartupPath, "OK_SalvaIstantanea.EXE"))
         Else
             MsgBox("Immagine copiata negli Appunti.")
         End If

@@ -5,6 +5,10 @@ Module OK_Geo
     Public CartellaOK_GeoRISORSE As String
     Public CartellaOK_Geo As String
     ''' <summary>
+    ''' The PDF converter's folder: c:\docs on Windows, /docs elsewhere.
+    ''' </summary>
+    Public CartellaDocs As String = If(Path.DirectorySeparatorChar = "\"c, "c:\docs", "/docs")
+    ''' <summary>
     ''' Set by Form1 before each MakeTrasparent call, which reads them.
     ''' </summary>
     Public FileRemoto, FileLocale As String
@@ -19,11 +23,11 @@ Module OK_Geo
         Dim Cartella As String
         Cartella = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
 
-        CartellaOK_Geo = Cartella & "\OK_Geo"
-        CartellaOK_GeoRISORSE = CartellaOK_Geo & "\RISORSE"
+        CartellaOK_Geo = Path.Combine(Cartella, "OK_Geo")
+        CartellaOK_GeoRISORSE = Path.Combine(CartellaOK_Geo, "RISORSE")
         Directory.CreateDirectory(CartellaOK_Geo)
         Directory.CreateDirectory(CartellaOK_GeoRISORSE)
-        Directory.CreateDirectory(CartellaOK_GeoRISORSE & "\CFG")
+        Directory.CreateDirectory(Path.Combine(CartellaOK_GeoRISORSE, "CFG"))
 
     End Sub
 End Module
