@@ -5,7 +5,7 @@ Module Scala
     ''' template per character, in this order.
     ''' </summary>
     Public Const Alfabeto As String = "0123456789NE"
-    Public ModelliCaratteri(11)(,) As Double
+    Public ModelliCaratteri(Alfabeto.Length - 1)(,) As Double
     ' Each glyph is brought to a square grid of LatoGriglia cells.
     Const LatoGriglia As Integer = 12
 
