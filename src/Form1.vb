@@ -102,6 +102,7 @@ Public Class Form1
                                         Replace(DecoMappa.ScalaMappa.ToString, ",", ".") & "|" & FileRemoto & "|" & vbCrLf
 
                 Clipboard.SetImage(DecoMappa.Immagine)
+                Immagine0.Dispose()
 
                 ' The border is trimmed on the clipboard copy only, so the _(NN) sheet on disk
                 ' stays as it was.
