@@ -58,7 +58,7 @@ Public Class Form1
 
         ' Sheets 1 to 100 are probed and gaps are skipped. Format pads the number, e.g. sheet 3 of
         ' Mappa.Pdf becomes Mappa_(03).PNG.
-        For CON = 1 To 99 + 1
+        For CON = 1 To 100
             If (Dir(Path.Combine(CartellaDocs, "Immagine" & CON.ToString & ".PNG"))) <> "" Then
                 FileRemoto = Path.Combine(CartellaDocs, "Immagine" & CON.ToString & ".PNG")
                 FileLocale = Path.GetDirectoryName(SorgentePDF) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(SorgentePDF) & "_(" & Format(CON, "00") & ").PNG"
@@ -71,7 +71,7 @@ Public Class Form1
 
 
         Dim EmpGenerale As String
-        For CON = 1 To 99 + 1
+        For CON = 1 To 100
 
             ' This must build the same name the first loop wrote, or the monochrome sheets are not
             ' found.
