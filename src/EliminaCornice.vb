@@ -15,14 +15,9 @@ Module EliminaCornice
         '-------------------------------------------------------------------
 
         Dim AppuntiBitmap As New Bitmap(Clipboard.GetImage())
-        Dim AppuntiBitmapWidth As Integer = AppuntiBitmap.Width
-        Dim AppuntiBitmapHeight As Integer = AppuntiBitmap.Height
 
-        Dim ImmagineHeight As Integer = AppuntiBitmapHeight
-        Dim ImmagineWidth As Integer = AppuntiBitmapWidth
-
-        Dim NuovoWidth As Integer = ImmagineWidth
-        Dim NuovoHeight As Integer = ImmagineHeight
+        Dim NuovoWidth As Integer = AppuntiBitmap.Width
+        Dim NuovoHeight As Integer = AppuntiBitmap.Height
 
 
         Dim SpostaX1 As Integer = CorniceX1 + 10
